@@ -1,0 +1,58 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmUserGroup_ListBox
+#Region "Windows Form Designer generated code "
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+        If Disposing Then
+            If Not components Is Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(Disposing)
+    End Sub
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents chkActive As System.Windows.Forms.CheckBox
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.chkActive = New System.Windows.Forms.CheckBox
+        Me.pnButtons.SuspendLayout()
+        Me.GBoxSearch.SuspendLayout()
+        CType(Me.dgListing, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'pnButtons
+        '
+        Me.pnButtons.Controls.Add(Me.chkActive)
+        Me.pnButtons.Controls.SetChildIndex(Me.chkActive, 0)
+        Me.pnButtons.Controls.SetChildIndex(Me.btnReport, 0)
+        Me.pnButtons.Controls.SetChildIndex(Me.btnExit, 0)
+        Me.pnButtons.Controls.SetChildIndex(Me.btnExport, 0)
+        Me.pnButtons.Controls.SetChildIndex(Me.btnSelect, 0)
+        '
+        'chkActive
+        '
+        Me.chkActive.Checked = True
+        Me.chkActive.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkActive.Location = New System.Drawing.Point(7, 12)
+        Me.chkActive.Name = "chkActive"
+        Me.chkActive.Size = New System.Drawing.Size(91, 18)
+        Me.chkActive.TabIndex = 8
+        Me.chkActive.Text = "Active Only"
+        '
+        'frmUserGroup_ListBox
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(837, 492)
+        Me.Name = "frmUserGroup_ListBox"
+        Me.pnButtons.ResumeLayout(False)
+        Me.GBoxSearch.ResumeLayout(False)
+        Me.GBoxSearch.PerformLayout()
+        CType(Me.dgListing, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+#End Region
+End Class
