@@ -752,7 +752,7 @@ Public Class frmUser
                         strOperatorPassword = txtPassword.Text.Trim
                     Else
                         strOperatorPassword = .Password
-                        gEncryption.Decrypt(strOperatorPassword)
+                        gcmlEncryption.Decrypt(strOperatorPassword)
 
                         If strOperatorPassword.IndexOf(Chr(253)) > 0 Then
                             strOperatorPassword = strOperatorPassword.Split(Chr(253))(1)
