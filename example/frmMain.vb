@@ -15,13 +15,15 @@ Public Class frmMain
         _hstHost = hstHost
         Name = "frmMain"
         Text = "Security example host - " & hstHost.Handler.UserName
-        ClientSize = New Size(640, 400)
+        ClientSize = New Size(800, 400)
         Dim mnuFile As New ToolStripMenuItem("&File")
         mnuFile.DropDownItems.Add("&Log out", Nothing, AddressOf LogOut_Click)
         mnuFile.DropDownItems.Add("E&xit", Nothing, Sub() Close())
         mnuMain.Items.Add(mnuFile)
         AddMenu("&Users", "mnuusers", "&Add", "mnuadduser", "&Edit", "mnuedituser", "&View", "mnuviewuser", "&Listing", "mnuuserlisting")
         AddMenu("User &groups", "mnuusergroups", "&Add", "mnuusergroup_add", "&Edit", "mnuusergroup_edit", "&View", "mnuusergroup_view", "&Listing", "mnuusergroup_listing")
+        AddMenu("&Function groups", "mnufunctiongroups", "&Add", "mnufunctiongroup_add", "&Edit", "mnufunctiongroup_edit", "&View", "mnufunctiongroup_view", "&Listing", "mnufunctiongroup_listing")
+        AddMenu("&Web function groups", "mnuwebfunctiongroups", "&Add", "mnuwebfunctiongroup_add", "&Edit", "mnuwebfunctiongroup_edit", "&View", "mnuwebfunctiongroup_view", "&Listing", "mnuwebfunctiongroup_listing")
         AddMenu("F&unctions", "mnufunctions", "&Functions", "mnufunction_edit", "Functions (&view)", "mnufunction_view", "&Web functions", "mnuwebfunction_edit", "Web functions (v&iew)", "mnuwebfunction_view")
         AddMenu("&Reports", "mnureports", "&Who has a function", "mnufunctionusers", "A user's &permissions", "mnuuserpermissions")
         AddMenu("&Account", "mnuaccount", "Change &password", "mnuchangepassword", "Change &authorisation", "mnuchangeauthorisation")
