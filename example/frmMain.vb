@@ -15,7 +15,7 @@ Public Class frmMain
         _hstHost = hstHost
         Name = "frmMain"
         Text = "Security example host - " & hstHost.Handler.UserName
-        ClientSize = New Size(800, 400)
+        ClientSize = New Size(1000, 400)
         Dim mnuFile As New ToolStripMenuItem("&File")
         mnuFile.DropDownItems.Add("&Log out", Nothing, AddressOf LogOut_Click)
         mnuFile.DropDownItems.Add("E&xit", Nothing, Sub() Close())

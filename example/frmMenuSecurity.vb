@@ -2,7 +2,7 @@ Imports CentralHandlerLibrary
 Imports LANTAVIA_Enums
 
 ''' <summary>
-''' The host's menu as a tree, to keep the module's secured functions in step with it: Secure adds the
+''' The host's menu as a tree under the application's root node, to keep the module's secured functions in step with it: Secure adds the
 ''' selected item (and its missing parents), Remove takes it out, Rename key renames its key in the
 ''' host and in the secured functions. Secured items are shown in bold.
 ''' </summary>
@@ -23,7 +23,6 @@ Public Class frmMenuSecurity
         Text = "Menu security"
         ClientSize = New Size(480, 376)
         cmbType.DataSource = [Enum].GetValues(GetType(enumLANTAVIAMenuItemType))
-        cmbType.SelectedItem = enumLANTAVIAMenuItemType.Node
         Dim btnSecure As New Button With {.Name = "btnSecure", .Text = "&Secure", .Location = New Point(320, 60), .Width = 150}
         Dim btnRemove As New Button With {.Name = "btnRemove", .Text = "&Remove", .Location = New Point(320, 92), .Width = 150}
         Dim btnRename As New Button With {.Name = "btnRename", .Text = "Re&name key", .Location = New Point(320, 180), .Width = 150}
@@ -36,10 +35,13 @@ Public Class frmMenuSecurity
         Controls.AddRange(New Control() {trvMenu, New Label With {.Text = "Item type:", .Location = New Point(320, 10), .AutoSize = True}, cmbType, btnSecure, btnRemove,
                                          New Label With {.Text = "Key:", .Location = New Point(320, 134), .AutoSize = True}, txtKey, btnRename, btnClose})
         LoadTree()
+        AddHandler Load, Sub() cmbType.SelectedItem = enumLANTAVIAMenuItemType.Node
     End Sub
 
-    ''' <summary>Top-level menus carry a cls_MenuStructure in their Tag, their items the key as a String.</summary>
+    ''' <summary>Under the application's root, the top-level menus carry a cls_MenuStructure in their Tag, their items the key as a String.</summary>
     Private Sub LoadTree()
+        Dim ndeRoot As New TreeNode("Security example") With {.Tag = New cls_MenuStructure With {._DecryptedMenuName = "mnuexample"}}
+        trvMenu.Nodes.Add(ndeRoot)
         For Each mnuTop As ToolStripMenuItem In _frmMain.mnuMain.Items
             If mnuTop.Tag Is Nothing Then Continue For
             Dim ndeTop As New TreeNode(mnuTop.Text.Replace("&", "")) With {.Tag = New cls_MenuStructure With {._DecryptedMenuName = CStr(mnuTop.Tag)}}
@@ -49,7 +51,7 @@ Public Class frmMenuSecurity
                 _dicMenuItems(ndeItem) = mnuItem
                 ndeTop.Nodes.Add(ndeItem)
             Next
-            trvMenu.Nodes.Add(ndeTop)
+            ndeRoot.Nodes.Add(ndeTop)
         Next
         trvMenu.ExpandAll()
         ShowSecured()
@@ -63,7 +65,7 @@ Public Class frmMenuSecurity
 
     Private Sub ShowSecured()
         Dim fntBold As New Font(trvMenu.Font, FontStyle.Bold)
-        For Each ndeNode As TreeNode In _dicMenuItems.Keys
+        For Each ndeNode As TreeNode In _dicMenuItems.Keys.Concat({trvMenu.Nodes(0)})
             ndeNode.NodeFont = If(_hstHost.Security.FunctionExists(KeyOf(ndeNode)), fntBold, trvMenu.Font)
         Next
     End Sub
@@ -98,7 +100,7 @@ Public Class frmMenuSecurity
         Else
             ndeNode.Tag = sNewKey
         End If
-        _dicMenuItems(ndeNode).Tag = sNewKey
+        If _dicMenuItems.ContainsKey(ndeNode) Then _dicMenuItems(ndeNode).Tag = sNewKey
         AfterChange()
     End Sub
 End Class

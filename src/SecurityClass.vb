@@ -504,8 +504,6 @@ GracefulExit:
 
             If ndeNode.Parent IsNot Nothing Then
                 sParentCode = GetTagObjectMenuName(ndeNode.Parent.Tag)
-            Else
-                GoTo GracefulExit
             End If
 
             If ndeNode.Parent IsNot Nothing Then
