@@ -41,12 +41,20 @@ Namespace Global.AdvancedSearch
         Friend Property Description As String = ""
 
         Public Sub New()
+            pnButtons.Name = "pnButtons"
+            GBoxSearch.Name = "GBoxSearch"
+            dgListing.Name = "dgListing"
+            btnSelect.Name = "btnSelect"
+            btnExit.Name = "btnExit"
+            btnAdvSearch.Name = "btnAdvSearch"
+            lstCondition.Name = "lstCondition"
             pnButtons.Dock = DockStyle.Bottom
             pnButtons.Height = 40
-            For Each btnButton As Button In {btnSelect, btnExport, btnReport, btnExit, btnLegendAtBottom}
-                btnButton.Size = New System.Drawing.Size(75, 24)
-                btnButton.Top = 8
+            Dim iLeft As Integer = 457
+            For Each btnButton As Button In {btnLegendAtBottom, btnSelect, btnExport, btnReport, btnExit}
+                btnButton.SetBounds(iLeft, 8, 75, 24)
                 pnButtons.Controls.Add(btnButton)
+                iLeft += 77
             Next
             btnSelect.Text = "&Select"
             btnExit.Text = "E&xit"

@@ -50,7 +50,7 @@ Namespace Global.AdvancedTextBox
         Private _bShowing As Boolean
         Private _btnBrowse As Button
         Private _eMode As DisplayMode
-        Private ReadOnly _lblDescription As New Label With {.AutoSize = True, .Visible = False}
+        Private ReadOnly _lblDescription As New Label With {.AutoEllipsis = True, .Visible = False}
 
         Public Property AlwaysExactMatch As Boolean
         Public Property BrowseButtonExist As Boolean
@@ -130,8 +130,17 @@ Namespace Global.AdvancedTextBox
             ShowDescriptionLabel()
         End Sub
 
+        ''' <summary>The description label stands right of the box (and its browse button), up to the next field.</summary>
         Private Sub ShowDescriptionLabel()
             _lblDescription.Visible = Visible AndAlso (_eMode = DisplayMode.CodeAndDescription OrElse _eMode = DisplayMode.CodeAndDescriptionReadOnly)
+            If Not _lblDescription.Visible OrElse Parent Is Nothing Then Return
+            Dim iLeft As Integer = If(_btnBrowse IsNot Nothing, Math.Max(Right, _btnBrowse.Right), Right) + 6
+            Dim iEnd As Integer = Parent.ClientSize.Width
+            For Each ctlOther As Control In Parent.Controls
+                If Not TypeOf ctlOther Is Label AndAlso ctlOther.Left >= iLeft AndAlso ctlOther.Top < Bottom AndAlso ctlOther.Bottom > Top Then iEnd = Math.Min(iEnd, ctlOther.Left)
+            Next
+            _lblDescription.SetBounds(iLeft, Top + 3, Math.Max(0, iEnd - iLeft - 6), Height - 3)
+            _lblDescription.BringToFront()
         End Sub
 
         ''' <summary>True when the box is empty or shows the record it resolved to.</summary>
@@ -254,11 +263,6 @@ Namespace Global.AdvancedTextBox
             If Parent IsNot Nothing AndAlso _lblDescription.Parent Is Nothing Then Parent.Controls.Add(_lblDescription)
         End Sub
 
-        Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
-            MyBase.OnLayout(levent)
-            Dim iRight As Integer = If(_btnBrowse IsNot Nothing AndAlso _btnBrowse.Visible, Math.Max(Right, _btnBrowse.Right), Right)
-            _lblDescription.Location = New System.Drawing.Point(iRight + 6, Top + 3)
-        End Sub
 
         Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
             MyBase.OnVisibleChanged(e)

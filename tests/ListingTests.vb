@@ -1,0 +1,40 @@
+''' <summary>The listings and pick lists on the stand-in list screen.</summary>
+Public Class ListingTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.CloseAll()
+    End Sub
+
+    <Fact>
+    Public Sub User_listing_filters_active_and_opens_the_row_in_edit_mode()
+        Dim hstHost As Example.Host = Sample.NewHost()
+        Dim frmList As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnuuserlisting", False))
+        Assert.Equal({"admin", "ann", "bob"}, Ui.Rows(frmList).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Username"))).ToArray)
+        Ui.Find(Of CheckBox)(frmList, "chkActive").Checked = False
+        Ui.Pump()
+        Assert.Equal(4, Ui.Rows(frmList).Rows.Count)
+
+        Dim grdList As DataGrid = Ui.Find(Of DataGrid)(frmList, "dgListing")
+        grdList.CurrentRowIndex = 2
+        grdList.ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Edit").PerformClick()
+        Ui.Pump()
+        Dim frmEdit As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "frmUser_Edit")
+        Assert.Equal("bob", Ui.Find(Of TextBox)(frmEdit, "txtUsername").Text)
+    End Sub
+
+    <Fact>
+    Public Sub User_group_pick_list_returns_the_chosen_group_to_the_user_form()
+        Dim hstHost As Example.Host = Sample.NewHost()
+        Dim frmAdd As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnuadduser", False))
+        Ui.PickWhenShown(Of BrataTec.frmUserGroup_ListBox)("UG2")
+        Ui.Click(frmAdd, "btnAdd")
+        Ui.PickWhenShown(Of BrataTec.frmUserGroup_ListBox)(Nothing)
+        Ui.Click(frmAdd, "btnAdd")
+        Dim trvMembers As TreeView = Ui.Find(Of TreeView)(frmAdd, "tvMemberOf")
+        Assert.Equal(1, trvMembers.Nodes.Count)
+        Assert.Equal("UG2", trvMembers.Nodes(0).Text)
+        Assert.Equal(2L, CLng(trvMembers.Nodes(0).Tag))
+    End Sub
+
+End Class
