@@ -79,6 +79,14 @@ Public Class Host
                 Return New frmUserGroup With {.Mode = ICS_Enums.enumFormOpeningMode.ViewWithBrowse}
             Case "mnuusergroup_listing"
                 Return New frmUserGroup_ListBox With {.Mode = LANTAVIA_Enums.enumFormOpeningMode.enmLoads_As_Listing}
+            Case "mnufunctiongroup_add", "mnuwebfunctiongroup_add"
+                Return New frmFunctionGroup With {.IsWebGroup = bWeb, .Mode = ICS_Enums.enumFormOpeningMode.AddNew}
+            Case "mnufunctiongroup_edit", "mnuwebfunctiongroup_edit"
+                Return New frmFunctionGroup With {.IsWebGroup = bWeb, .Mode = ICS_Enums.enumFormOpeningMode.EditWithBrowse}
+            Case "mnufunctiongroup_view", "mnuwebfunctiongroup_view"
+                Return New frmFunctionGroup With {.IsWebGroup = bWeb, .Mode = ICS_Enums.enumFormOpeningMode.ViewWithBrowse}
+            Case "mnufunctiongroup_listing", "mnuwebfunctiongroup_listing"
+                Return New frmFunctionGroup_ListBox With {.IsWebGroup = bWeb, .Mode = ICS_Enums.enumFormOpeningMode.MAINTENANCE_SCREEN}
             Case "mnufunction_edit", "mnuwebfunction_edit"
                 Return New frmFunction With {.WebMode = bWeb, .Mode = LANTAVIA_Enums.enumFormOpeningMode.Edit}
             Case "mnufunction_view", "mnuwebfunction_view"
@@ -102,6 +110,8 @@ Public Class Host
                 Return New frmUserListBox With {.Mode = ICS_Enums.enumFormOpeningMode.Listbox}
             Case "mnuusergroup_listbox"
                 Return New frmUserGroup_ListBox With {.Mode = LANTAVIA_Enums.enumFormOpeningMode.enmLoads_As_ListBox}
+            Case "mnufunctiongroup_listbox", "mnuwebfunctiongroup_listbox"
+                Return New frmFunctionGroup_ListBox With {.IsWebGroup = sMenuName.ToLower.StartsWith("mnuweb"), .Mode = ICS_Enums.enumFormOpeningMode.SELECTION_SCREEN}
             Case "mnufunction_listbox"
                 Return New frmFunctionListing With {.Mode = ICS_Enums.enumFormOpeningMode.LISTBOX}
             Case "mnubranch_listbox"

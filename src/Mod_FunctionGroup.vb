@@ -309,8 +309,9 @@ Module Mod_FunctionGroup
             '-- ML not found, Checking if Function code exists
             _SearchOption.SearchKey = _FunctionGroup.Code
             _SearchOption.SearchType = SearchFunctionGroup_Types.Code_EqualTo
+            _SearchOption.ExceptID = _FunctionGroup.ID
             ' Base rows are matched in every language, but ML rows only in this language. ExceptID
-            ' stays 0, so any row that matches counts as found.
+            ' keeps the group's own row from counting as a clash.
             Select Case IsFunctionGroupExist(_SearchOption, False, _FunctionGroup.ML.LanguageID)
               Case TrueFalseErrorType.False
                 '-- Code not found, insert the ML

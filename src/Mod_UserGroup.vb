@@ -153,7 +153,7 @@ Module Mod_UserGroup
                             .UserGroupID = _UserGroup.ID
                             .FunctionGroupID = _UserGroup.FunctionGroupID(i)
                         End With
-                        strSQL = strSQL & Mod_UserGroup_FunctionGroup.GetSQL_Insert_UserGroup_FunctionGroup(_UserGroup_FunctionGroup)
+                        strSQL = strSQL & Mod_UserGroup_FunctionGroup.GetSQL_Insert_UserGroup_FunctionGroup(_UserGroup_FunctionGroup, _UserGroupBigIntID)
                     Next i
 
                     ' Everything built above goes out as one batch inside one transaction. A

@@ -108,9 +108,10 @@ Module Mod_UserGroup_FunctionGroup
 #Region " Insert "
 
     ''' <summary>
-    ''' Builds one INSERT without running it. Returns an empty string on failure.
+    ''' Builds one INSERT without running it. Returns an empty string on failure. A new group's
+    ''' links give sAutoUserGroupID, the SQL variable that holds its identity, for the UserGroupID.
     ''' </summary>
-    Public Function GetSQL_Insert_UserGroup_FunctionGroup(typUserGroup_FunctionGroup As cls_UserGroup_FunctionGroup) As String
+    Public Function GetSQL_Insert_UserGroup_FunctionGroup(typUserGroup_FunctionGroup As cls_UserGroup_FunctionGroup, Optional ByVal sAutoUserGroupID As String = "") As String
         Dim strSQLAction As String = ""
 
         Try
@@ -123,7 +124,7 @@ Module Mod_UserGroup_FunctionGroup
                 strSQLAction &= " ) "
                 strSQLAction &= " VALUES "
                 strSQLAction &= " ( "
-                strSQLAction &= "  " & .UserGroupID
+                strSQLAction &= "  " & If(sAutoUserGroupID = "", CStr(.UserGroupID), sAutoUserGroupID)
                 ' A FunctionGroupID of 0 writes the @AutoFunctionGroupID placeholder. The caller
                 ' must declare and set it earlier in the same batch.
                 If .FunctionGroupID = 0 Then

@@ -418,6 +418,9 @@ Public Class frmFunction
     ''' call MyBase.Refresh, so any caller loses unsaved changes.
     ''' </summary>
     Public Overrides Sub Refresh()
+        ' Mono's Control.OnEnabledChanged calls Refresh whenever a modal dialog disables and
+        ' re-enables the open forms; only a caller's Refresh reloads, or unsaved changes are lost.
+        If New StackFrame(1).GetMethod().Name = "OnEnabledChanged" Then Exit Sub
         'Reload all the functions available
         Try
             LoadFunctions()

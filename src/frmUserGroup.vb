@@ -75,6 +75,9 @@ Public Class frmUserGroup
     ''' </summary>
     Public Overrides Sub Refresh()
 
+        ' Mono's Control.OnEnabledChanged calls Refresh whenever a modal dialog disables and
+        ' re-enables the open forms; only a caller's Refresh reloads, or unsaved changes are lost.
+        If New StackFrame(1).GetMethod().Name = "OnEnabledChanged" Then Exit Sub
         Try
             LoadDetailToForm(_typUserGroup)
         Catch exp As Exception

@@ -80,7 +80,7 @@ INSERT INTO ModuleInstalled VALUES (1, 'User'), (12, 'ICS Mobile');
 
 INSERT INTO Param (ID, ParamType, Code, Description) VALUES
  (1, 'YES_NO', 'Y', 'Yes'), (2, 'YES_NO', 'N', 'No'),
- (11, 'RECORD_LOCK_TYPE', '228', 'User'), (12, 'RECORD_LOCK_TYPE', '229', 'User Group'), (13, 'RECORD_LOCK_TYPE', '231', 'Functions'),
+ (11, 'RECORD_LOCK_TYPE', '228', 'User'), (12, 'RECORD_LOCK_TYPE', '229', 'User Group'), (14, 'RECORD_LOCK_TYPE', '230', 'Function Group'), (13, 'RECORD_LOCK_TYPE', '231', 'Functions'),
  (21, 'COUNTRY', 'AU', 'Australia'), (22, 'COUNTRY', 'DE', 'Germany'), (23, 'COUNTRY', 'NZ', 'New Zealand'),
  (31, 'PURCHASE_ORDER_AUTH_LEVEL', 'L1', 'Up to 1,000'), (32, 'PURCHASE_ORDER_AUTH_LEVEL', 'L2', 'Up to 10,000'),
  (41, 'SECURITY_LEVEL', 'LOW', 'Low'), (42, 'SECURITY_LEVEL', 'HIGH', 'High');

@@ -37,4 +37,31 @@ Public Class ListingTests
         Assert.Equal(2L, CLng(trvMembers.Nodes(0).Tag))
     End Sub
 
+    <Fact>
+    Public Sub Function_group_listings_keep_web_groups_apart_and_open_the_row_in_view_mode()
+        Dim hstHost As Example.Host = Sample.NewHost()
+        Dim frmList As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnufunctiongroup_listing", False))
+        Assert.Equal({"FG1", "FG2"}, Ui.Rows(frmList).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Code"))).ToArray)
+        Dim frmWebList As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnuwebfunctiongroup_listing", False))
+        Assert.Equal({"WFG"}, Ui.Rows(frmWebList).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Code"))).ToArray)
+
+        Dim grdList As DataGrid = Ui.Find(Of DataGrid)(frmList, "dgListing")
+        grdList.CurrentRowIndex = 1
+        grdList.ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "View").PerformClick()
+        Ui.Pump()
+        Dim frmView As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "frmFunctionGroup_View")
+        Assert.Equal("Stock", Ui.Find(Of TextBox)(frmView, "txtDescription").Text)
+    End Sub
+
+    <Fact>
+    Public Sub Function_pick_list_fills_the_function_box()
+        Dim hstHost As Example.Host = Sample.NewHost()
+        Dim frmUsers As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnufunctionusers", False))
+        Ui.PickWhenShown(Of BrataTec.frmFunctionListing)("F2")
+        Ui.Click(frmUsers, "btnBrowseFunction")
+        Dim txtFunction As AdvancedTextBox.AdvancedTextBox = Ui.Find(Of AdvancedTextBox.AdvancedTextBox)(frmUsers, "txtFunction")
+        Assert.Equal(2L, txtFunction.ID)
+        Assert.Equal("F2", txtFunction.Text)
+    End Sub
+
 End Class

@@ -21,8 +21,8 @@ End Module
 ''' <summary>A host on a new database, with the super user logged in and a few records.</summary>
 Public Module Sample
     ''' <summary>Users ann, bob (in group UG1) and cy (inactive, in no group); groups UG1, UG2, UG3 (UG3 inactive); function groups FG1, FG2 and the web group WFG; functions F1..F3.</summary>
-    Public Function NewHost() As Example.Host
-        Dim hstHost As New Example.Host(TestDatabase.NewFile(), Example.Host.DefaultLanguageID, False)
+    Public Function NewHost(Optional ByVal sFile As String = "") As Example.Host
+        Dim hstHost As New Example.Host(If(sFile = "", TestDatabase.NewFile(), sFile), Example.Host.DefaultLanguageID, False)
         Dim lAnn As Long = TestDatabase.AddUser(hstHost, "ann", "annpw")
         Dim lBob As Long = TestDatabase.AddUser(hstHost, "bob", "bobpw")
         Dim lCy As Long = TestDatabase.AddUser(hstHost, "cy", "cypw")
