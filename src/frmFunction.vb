@@ -143,7 +143,7 @@ Public Class frmFunction
             Dim parentNode As TreeNode = _ndeSelectedNode
             Dim ndeInsertAfter As TreeNode = GetNewNode()
 
-            If ndeInsertAfter Is Nothing Then Exit Sub
+            If ndeInsertAfter Is Nothing OrElse ndeInsertAfter.Tag Is Nothing Then Exit Sub
             Dim typInsert As cls_Function = CType(_lstFunctions(ndeInsertAfter.Tag), cls_Function)
 
             'If at first level then add at the parent level
@@ -180,7 +180,7 @@ Public Class frmFunction
             Dim parentNode As TreeNode = _ndeSelectedNode
             Dim ndeInsert As TreeNode = GetNewNode()
 
-            If ndeInsert Is Nothing Then Exit Sub
+            If ndeInsert Is Nothing OrElse ndeInsert.Tag Is Nothing Then Exit Sub
             Dim typInsert As cls_Function = CType(_lstFunctions(ndeInsert.Tag), cls_Function)
 
             iIndex = parentNode.Index
@@ -502,6 +502,7 @@ Public Class frmFunction
 
             Dim ndeMove As TreeNode = _ndeSelectedNode
             Dim ndeParent As TreeNode
+            Dim iIndex As Integer
 
             ' The node can move only if there is a node below
             ' it with the same parent.
@@ -517,11 +518,11 @@ Public Class frmFunction
                     Exit Sub
                 End If
 
+                ' The position is read before Remove (Mono's Index of a removed node is 0). In
+                ' [A, B, C], moving A leaves [B, C], and inserting at 0 + 1 gives [B, A, C].
+                iIndex = ndeMove.Index
                 ndeMove.Remove()
-                ' ndeMove.Index is read after Remove and still gives the old position, which this
-                ' insert depends on. In [A, B, C], moving A leaves [B, C], and inserting at 0 + 1
-                ' gives [B, A, C].
-                trvFunctions.Nodes.Insert(ndeMove.Index + 1, ndeMove)
+                trvFunctions.Nodes.Insert(iIndex + 1, ndeMove)
 
             Else
                 ' This node is a child.
@@ -534,8 +535,9 @@ Public Class frmFunction
                 End If
 
                 ' Move the node over one position.
+                iIndex = ndeMove.Index
                 ndeMove.Remove()
-                ndeParent.Nodes.Insert(ndeMove.Index + 1, ndeMove)
+                ndeParent.Nodes.Insert(iIndex + 1, ndeMove)
             End If
 
             trvFunctions.SelectedNode = ndeMove
@@ -555,22 +557,25 @@ Public Class frmFunction
 
             Dim ndeMove As TreeNode = _ndeSelectedNode
             Dim ndeParent As TreeNode
+            Dim iIndex As Integer
 
             trvFunctions.BeginUpdate()
 
             ' See if the node is at the root or not.
             If ndeMove.Parent Is Nothing Then
-                ' This node is at the root. Move it up one position at the root.
+                ' This node is at the root. Move it up one position at the root. As in MoveDown,
+                ' the position is read before Remove. In [A, B, C], moving B leaves [A, C], and
+                ' inserting at 1 - 1 gives [B, A, C].
+                iIndex = ndeMove.Index
                 ndeMove.Remove()
-                ' As in MoveDown, Index still holds the position from before Remove. In [A, B, C],
-                ' moving B leaves [A, C], and inserting at 1 - 1 gives [B, A, C].
-                trvFunctions.Nodes.Insert(ndeMove.Index - 1, ndeMove)
+                trvFunctions.Nodes.Insert(iIndex - 1, ndeMove)
 
             Else
                 ' This node is a child. Move it up one position in its subtree.
                 ndeParent = ndeMove.Parent
+                iIndex = ndeMove.Index
                 ndeMove.Remove()
-                ndeParent.Nodes.Insert(ndeMove.Index - 1, ndeMove)
+                ndeParent.Nodes.Insert(iIndex - 1, ndeMove)
             End If
 
             trvFunctions.SelectedNode = ndeMove
