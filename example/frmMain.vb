@@ -42,21 +42,14 @@ Public Class frmMain
         mnuMain.Items.Add(mnuTop)
     End Sub
 
-    ''' <summary>The menu items that carry a key, top-level menus included.</summary>
-    Friend Iterator Function KeyedItems() As IEnumerable(Of ToolStripMenuItem)
+    ''' <summary>Enables each item whose key the user has the permission of, and each menu that holds such an item.</summary>
+    Friend Sub ApplyPermissions()
         For Each mnuTop As ToolStripMenuItem In mnuMain.Items
             If mnuTop.Tag Is Nothing Then Continue For
-            Yield mnuTop
             For Each mnuItem As ToolStripMenuItem In mnuTop.DropDownItems
-                Yield mnuItem
+                mnuItem.Enabled = _hstHost.Security.Permission(CStr(mnuItem.Tag))
             Next
-        Next
-    End Function
-
-    ''' <summary>Enables each item whose key the user has the permission of.</summary>
-    Friend Sub ApplyPermissions()
-        For Each mnuItem As ToolStripMenuItem In KeyedItems()
-            mnuItem.Enabled = _hstHost.Security.Permission(CStr(mnuItem.Tag))
+            mnuTop.Enabled = mnuTop.DropDownItems.Cast(Of ToolStripMenuItem).Any(Function(mnuItem) mnuItem.Enabled)
         Next
     End Sub
 
