@@ -70,6 +70,13 @@ Public Class UserFormTests
         Assert.Contains("[stdRecordLocked] The record is locked by ann.", swrMessages.ToString)
         Assert.Equal("", Ui.Find(Of TextBox)(frmEdit, "txtName").Text)
 
+        ' View mode shows the user read-only.
+        Dim frmView As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnuviewuser", False))
+        Ui.Type(frmView, "txtUsername", "ann")
+        Assert.Equal("ann", Ui.Find(Of TextBox)(frmView, "txtName").Text)
+        Assert.True(Ui.Find(Of TextBox)(frmView, "txtName").ReadOnly)
+        Assert.False(Ui.Find(Of Button)(frmView, "btnSave").Enabled)
+
         ' The new user logs in with its password.
         Assert.True(hstHost.Login("dan", "danpw"))
     End Sub
