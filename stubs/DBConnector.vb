@@ -90,7 +90,7 @@ Namespace Global.DBConnector
         End Function
 
         ''' <summary>Runs a SQLite script as it is (used for the schema and the stand-ins' data).</summary>
-        Public Sub RunScript(ByVal sScript As String)
+        Private Sub RunScript(ByVal sScript As String)
             Using cmdScript As New SqliteCommand(sScript, _cnConnection)
                 cmdScript.Transaction = _trnTransaction
                 cmdScript.ExecuteNonQuery()
