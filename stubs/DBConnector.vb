@@ -410,7 +410,7 @@ Namespace Global.DBConnector
                 Else
                     sbSQL.Append(tok.Text)
                 End If
-                ' SQL Server compares text case-insensitively.
+                ' SQL Server compares text case-insensitively: a string after = or <> (lexed as < and >).
                 If tok.Kind = "s" AndAlso (sPrevious = "=" OrElse sPrevious = ">") Then sbSQL.Append(" COLLATE NOCASE")
                 If tok.Kind = "w" AndAlso tok.Upper = "DELETE" AndAlso NextSignificant(lstStatement, i).Upper <> "FROM" Then sbSQL.Append(" FROM")
                 sPrevious = tok.Upper

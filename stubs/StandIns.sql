@@ -32,10 +32,7 @@ INSERT INTO Message VALUES
  ('frmUser_9', 1, 'The driver is already linked to the user {0}.'),
  ('stdEmptyInvalid', 1, '{0} is empty or not valid.'),
  ('stdNotLockedError', 1, 'The record is no longer locked by you; it was not saved.'),
- ('stdRecordLocked', 1, 'The record is locked by {0}.'),
- ('frmUser_3', 2, 'Bitte einen Benutzernamen eingeben.'),
- ('frmFunction_3', 2, 'Die Funktionen wurden gespeichert.'),
- ('stdRecordLocked', 2, 'Der Datensatz ist von {0} gesperrt.');
+ ('stdRecordLocked', 1, 'The record is locked by {0}.');
 
 CREATE TABLE Caption (FormName TEXT NOT NULL, ControlName TEXT NOT NULL, LanguageID INTEGER NOT NULL, Caption TEXT NOT NULL);
 INSERT INTO Caption VALUES
