@@ -709,6 +709,10 @@ GracefulExit:
 
                 bOK = clsFunction.UpdateFunction(clsTheFunction)
             Next iCount
+            If bOK AndAlso _hstFunctions IsNot Nothing Then
+                _hstFunctions.Remove(sExistingCode.ToLower)
+                _hstFunctions((sNewCode.ToLower)) = True
+            End If
 
         Catch ex As Exception
             gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, MsgBoxStyle.Critical)

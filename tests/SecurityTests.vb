@@ -62,6 +62,10 @@ Public Class SecurityTests
         Assert.True(hstHost.Security.UpdateMultipleMenuSecurityItems("mnuadduser", "mnunewuser", "New user", LANTAVIA_Enums.enumFunctionType.Button))
         Assert.Equal("New user", TestDatabase.Data(hstHost).Query("SELECT Description FROM [Function] WHERE Code = 'mnunewuser'").Rows(0)(0))
         Assert.Equal(0, TestDatabase.Data(hstHost).Query("SELECT ID FROM [Function] WHERE Code = 'mnuadduser'").Rows.Count)
+
+        ndeAdd.Tag = "mnunewuser"
+        Assert.True(hstHost.Security.RemoveNodeSecurity(ndeAdd))
+        Assert.Equal(0, TestDatabase.Data(hstHost).Query("SELECT ID FROM [Function] WHERE Code = 'mnunewuser'").Rows.Count)
     End Sub
 
 End Class
