@@ -185,6 +185,7 @@ Partial Class frmFunction
         Me.Controls.Add(Me.Splitter1)
         Me.Controls.Add(Me.pnlMoveButtons)
         Me.Controls.Add(Me.pnlButtons)
+        Me.KeyPreview = True
         Me.MinimumSize = New System.Drawing.Size(480, 347)
         Me.Name = "frmFunction"
         Me.Text = "Function"

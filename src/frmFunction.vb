@@ -914,11 +914,13 @@ Public Class frmFunction
         End Try
     End Sub
 
-    Private Sub trvFunctions_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles trvFunctions.KeyDown
+    ' The form's KeyDown (KeyPreview is set in the designer): Mono's TreeView moves the selection on an
+    ' arrow key before it raises its own KeyDown, so the form takes the keys first and marks a move handled.
+    Private Sub trvFunctions_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         'KeyDown event so that Nodes can be moved up and down with ctrl + up & down arrow key
         Try
             'Only allow non-browsing keys
-            If sender.ModifierKeys <> System.Windows.Forms.Keys.Control Then Exit Sub
+            If sender.ModifierKeys <> System.Windows.Forms.Keys.Control OrElse Not trvFunctions.Focused Then Exit Sub
 
             ' The test above passes only for Ctrl alone; Ctrl with Shift or Alt is ignored.
             Select Case e.KeyCode
@@ -933,7 +935,11 @@ Public Class frmFunction
 
                 Case System.Windows.Forms.Keys.Down
                     MoveDown()
+
+                Case Else
+                    Exit Sub
             End Select
+            e.Handled = True
 
         Catch ex As Exception
             gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, MsgBoxStyle.Critical)

@@ -30,9 +30,13 @@ Namespace Global.CommonLibrary
             txtBox.ReadOnly = bReadonly
         End Sub
 
-        ''' <summary>Read-only: the combo is hidden and the text box beside it shows its text instead.</summary>
+        ''' <summary>Read-only: the combo is hidden and the text box beside it shows its current text instead, also after the combo is filled or changed.</summary>
         Public Sub ChangeReadonlyComboBox(ByVal cmbBox As ComboBox, ByVal txtHidden As TextBox, ByVal bReadonly As Boolean)
-            txtHidden.Text = cmbBox.Text
+            ' The selected item's text: Mono's combo takes a new DisplayMember into its Text without raising TextChanged.
+            Dim ehdShowText As EventHandler = Sub() txtHidden.Text = If(cmbBox.SelectedItem Is Nothing, cmbBox.Text, cmbBox.GetItemText(cmbBox.SelectedItem))
+            ehdShowText(cmbBox, EventArgs.Empty)
+            AddHandler cmbBox.TextChanged, ehdShowText
+            AddHandler cmbBox.DisplayMemberChanged, ehdShowText
             txtHidden.Location = cmbBox.Location
             txtHidden.ReadOnly = True
             txtHidden.Visible = bReadonly
