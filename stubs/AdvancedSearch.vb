@@ -75,6 +75,8 @@ Namespace Global.AdvancedSearch
             Controls.Add(GBoxSearch)
             Controls.Add(pnButtons)
             CancelButton = btnExit
+            ' The size of a list made without one (the host's and the parameters' pick lists); the module's listings set theirs in their designers.
+            ClientSize = New System.Drawing.Size(848, 492)
         End Sub
 
         ''' <summary>Listbox: a pick list that returns the chosen row. Listing: a list whose context menu opens rows.</summary>

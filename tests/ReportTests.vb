@@ -29,6 +29,10 @@ Public Class ReportTests
         Assert.Equal("P=2 C1=1 C2=0 C3=0 R=1", fnImages())
         Ui.Type(frmPermissions, "txtUserName", "cy")
         Assert.Equal("P=0 C1=0 C2=0 C3=0 R=0", fnImages())
+
+        ' The three states look different: unticked, ticked, grey.
+        Dim fnPixels = Function(i As Integer) String.Join(",", From y In Enumerable.Range(0, 16) From x In Enumerable.Range(0, 16) Select CType(trvFunctions.ImageList.Images(i), Bitmap).GetPixel(x, y).ToArgb)
+        Assert.Equal(3, {0, 1, 2}.Select(fnPixels).Distinct.Count)
     End Sub
 
     <Fact>
