@@ -111,6 +111,8 @@ Module Mod_FunctionGroup
 
           '-- Insert FunctionGroup
           sSQL = GetSQL_Insert_FunctionGroup(_FunctionGroup)
+          '-- No statement (a blank code, already reported): the links below would take a stale identity
+          If sSQL = "" Then Return False
 
           '-- Get AutoFunctionGroupID (this variable will be declared earlier in the script)
           Dim sAutoFunctionGroupID As String = "@AutoFunctionGroupID"
@@ -290,6 +292,14 @@ Module Mod_FunctionGroup
 
       '-- Update FunctionGroup (for single language or all languages)
       If glngLanguage.CurrentLanguageID = glngLanguage.DefaultLanguageID Then
+        '-- As in InsertFunctionGroup, the code must not be another group's in any language
+        Select Case IsFunctionGroupExist(New SearchFunctionGroup_OptionTypes With {.SearchKey = _FunctionGroup.Code, .SearchType = SearchFunctionGroup_Types.Code_EqualTo, .ExceptID = _FunctionGroup.ID}, True)
+          Case TrueFalseErrorType.True
+            gchlHandler.MLMsg_Handler("frmFunctionGroup_7", MsgBoxStyle.Exclamation)
+            Return False
+          Case TrueFalseErrorType.Error
+            Return False
+        End Select
         sSQL = GetSQL_Update_FunctionGroup(_FunctionGroup) & vbCrLf
       Else
         '-- If it's in multi-language data
@@ -754,8 +764,8 @@ Module Mod_FunctionGroup
           '-- if ExceptID is greater than 0
           If SearchOpt.ExceptID > 0 Then
             '-- Search ID From Result
-            If dst.Tables(0).Rows(0).Item("ID") = SearchOpt.ExceptID Then
-              '-- if Except ID is the same with the ID from search result
+            If dst.Tables(0).Select("ID <> " & SearchOpt.ExceptID).Length = 0 Then
+              '-- if Except ID is the only ID in the search result
               Return TrueFalseErrorType.False '-- not found
             Else
               '-- if Except ID is found on other record of the same FunctionGroup

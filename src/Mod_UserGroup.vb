@@ -111,6 +111,9 @@ Module Mod_UserGroup
                                   True)
                 Case TrueFalseErrorType.False
                     strSQL = GetSQL_Insert_UserGroup(_UserGroup)
+                    ' No statement (a blank code, already reported): the links below would take a
+                    ' stale identity.
+                    If strSQL = "" Then Return False
 
                     '*** Added On 25-May-2010, Get the IDENTITY VALUE of earlier INSERT SQL Statemnt - Begin
                     Dim _UserGroupBigIntID As String = "@AutoGroupUserID"
@@ -192,6 +195,16 @@ Module Mod_UserGroup
 
             '*** 19 Dec 2016, Improve the Update Detail with ML checking - Begin
             If gchlHandler.Language.CurrentLanguageID = gchlHandler.Language.DefaultLanguageID Then
+                ' As in SaveUserGroup, the code must not be another group's in any language.
+                Select Case IsUserGroupExist(New SearchUserGroup_OptionTypes() With
+                                      {.SearchKey = _UserGroup.Code, .SearchType = SearchUserGroup_Types.Code_EqualTo, .ExceptID = _UserGroup.ID},
+                                      True)
+                    Case TrueFalseErrorType.True
+                        gchlHandler.MLMsg_Handler("frmUserGroup_7", MsgBoxStyle.Exclamation)
+                        Return False
+                    Case TrueFalseErrorType.Error
+                        Return False
+                End Select
                 '*** Meanwhile, strSQL value will be filled with SQL Update statement for core_table
                 strSQL = GetSQL_Update_UserGroup(_UserGroup)
 
@@ -518,12 +531,13 @@ Module Mod_UserGroup
                 Case TrueFalseErrorType.True
                     bIsExist = TrueFalseErrorType.False
                 Case TrueFalseErrorType.False
-                    ' UNION names its single column after the first SELECT, so the row exposes
-                    ' [ID] even when it came from [UserGroup_ML].[UserGroupID]. UNION also drops
+                    ' UNION names its single column after the first SELECT, so the rows expose
+                    ' [ID] even when they came from [UserGroup_ML].[UserGroupID]. UNION also drops
                     ' duplicates: if code "ADM" belongs to group 5 in both tables, one row with ID
-                    ' 5 comes back, and ExceptID 5 then reports Not Exist.
+                    ' 5 comes back, and ExceptID 5 then reports Not Exist. Any row of another
+                    ' group is a clash.
                     If SearchOpt.ExceptID > 0 Then
-                        If dtsResult.Tables(0).Rows(0).Item("ID") = SearchOpt.ExceptID Then
+                        If dtsResult.Tables(0).Select("ID <> " & SearchOpt.ExceptID).Length = 0 Then
                             bIsExist = TrueFalseErrorType.False
                         Else
                             bIsExist = TrueFalseErrorType.True

@@ -371,6 +371,7 @@ Public Class SecurityClass
                     dstResults = gdbcConnector.GetDataSet("SELECT * FROM [Function] WHERE [ParentID] = " & clsFunctionTemp.ID)
                     Select Case gdbcConnector.DatasetIsEmpty(dstResults)
                         Case TrueFalseErrorType.Error
+                            gdbcConnector.RollbackTransaction()
                             gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod.Name, gdbcConnector.GetErrorException, MsgBoxStyle.Critical)
                             GoTo GracefulExit
                         Case TrueFalseErrorType.True

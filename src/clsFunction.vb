@@ -387,7 +387,7 @@ Public Class clsFunction
 				Else
 
 					' A new entry already marked deleted never reached the database, so nothing is
-					' written and bolDone keeps the previous entry's result.
+					' written, and there is nothing to fail.
 					If Not typFunction._IsDeleted Then '12/02/2009
 						'----------------------------------------------------------------
 						' insert a new record in the Function table
@@ -420,6 +420,8 @@ Public Class clsFunction
 
 
 						End Select
+					Else
+						bolDone = True
 					End If '12/02/2009
 
 				End If
@@ -440,6 +442,7 @@ Public Class clsFunction
 			Return bolDone
 
 		Catch ex As Exception
+			gdbcConnector.RollbackTransaction()
 			gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, MsgBoxStyle.Critical)
 			Return False
 		End Try

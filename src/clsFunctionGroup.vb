@@ -36,6 +36,9 @@ Public Class clsFunctionGroup
             ElseIf eSearch = eSearchField.Code Then
                 sSQL = sSQL & " ) As [FunctionGroup] "
                 sSQL = sSQL & " WHERE Code = " & chlHandler.DatabaseObject.Str2SQL(sCode)
+            Else
+                sSQL = sSQL & " ) As [FunctionGroup] "
+                sSQL = sSQL & " WHERE Description = " & chlHandler.DatabaseObject.Str2SQL(sDescription)
             End If
 
             ' The AND relies on a WHERE clause having been added above. The web-group filter

@@ -426,7 +426,8 @@ Public Class clsUser
                             gchlHandler.Err_Handler(Reflection.MethodBase.GetCurrentMethod.Name, gdbcConnector.GetErrorException, MsgBoxStyle.Critical)
                             Return TrueFalseErrorType.ErrorCondi
                         Case TrueFalseErrorType.TrueCondi
-                            Return TrueFalseErrorType.TrueCondi
+                            ' The result set is empty: no user was found.
+                            Return TrueFalseErrorType.FalseCondi
                     End Select
                 End If
             End With

@@ -196,7 +196,8 @@ Public Class frmFunctionItem
 
 
             ' All checks run before any field is written, so a rejected save leaves FunctionClass
-            ' unchanged.
+            ' unchanged. A new entry opened with no class gets one here.
+            If Me._typFunction Is Nothing Then Me._typFunction = New cls_Function
             Me._typFunction.Code = Me.txtName.Text
             Me._typFunction.Description = Me.txtTitle.Text
 

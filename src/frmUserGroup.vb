@@ -479,10 +479,11 @@ Public Class frmUserGroup
                             typUserGroup = Nothing
                             txtGroupName.ID = 0
                             Exit Sub
-                        ' On -1 the lock is taken, but the record is cleared and nothing is shown
-                        ' on the form.
+                        ' On -1 the record is cleared and nothing is shown on the form, so the lock
+                        ' taken here is given back.
                         Case -1
                             clsRecordLock.LockRecord(_lLockTypeID, typUserGroup.ID, gtypConnection, typUserGroup.Description)
+                            clsRecordLock.UnLockRecord(_lLockTypeID, typUserGroup.ID, gtypConnection)
                             typUserGroup = Nothing
                             Exit Sub
                     End Select

@@ -137,7 +137,10 @@ Public Class frmUserPermissions
                                     Continue For
                                 End If
 
-                                If .Item("Checked") = DBConnector.YesNoType._Yes Then
+                                If ndeNode.SelectedImageIndex = TickUntickGray._Grayed Then
+                                    ' A child's row came first and greyed this node; its own row
+                                    ' does not change that its children differ.
+                                ElseIf .Item("Checked") = DBConnector.YesNoType._Yes Then
                                     ndeNode.Checked = True
                                     ndeNode.ImageIndex = TickUntickGray._Tick
                                     ndeNode.SelectedImageIndex = ndeNode.ImageIndex

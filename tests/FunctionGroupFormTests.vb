@@ -55,6 +55,13 @@ Public Class FunctionGroupFormTests
         Assert.Equal({1L, 2L}, Links(dbcData, "SELECT UserGroupID FROM UserGroup_FunctionGroup WHERE FunctionGroupID = " & lGroup))
         Assert.Equal("Invoicing", dbcData.Query("SELECT Description FROM FunctionGroup WHERE ID = " & lGroup).Rows(0)(0))
 
+        ' Another group's code is refused on edit too.
+        Ui.Type(frmEdit, "txtGroupCode", "FG2")
+        Ui.Type(frmEdit, "txtGroupCode", "FG1")
+        Ui.Click(frmEdit, "btnSave")
+        Assert.Equal(1, dbcData.Query("SELECT ID FROM FunctionGroup WHERE Code = 'FG1'").Rows.Count)
+        Ui.Click(frmEdit, "btnClear")
+
         ' A member of UG1 has the group's function, and only that one.
         Assert.True(hstHost.Login("ann", "annpw"))
         Assert.True(hstHost.Security.Permission("F2"))
@@ -72,6 +79,16 @@ Public Class FunctionGroupFormTests
         Assert.Equal("Invoicing", TestDatabase.Data(hstGerman).Query("SELECT Description FROM FunctionGroup WHERE ID = " & lGroup).Rows(0)(0))
         Ui.Type(frmEdit, "txtGroupCode", "FG9")
         Assert.Equal("Rechnungen", Ui.Find(Of TextBox)(frmEdit, "txtDescription").Text)
+
+        ' FG2 keeps its code, but another group has that code in this language: refused.
+        dbcData.Execute("UPDATE FunctionGroup_ML SET Code = 'FG2' WHERE FunctionGroupID = @p0", lGroup)
+        Ui.Click(frmEdit, "btnClear")
+        Ui.PickWhenShown(Of BrataTec.frmFunctionGroup_ListBox)("FG2")
+        Ui.Click(frmEdit, "btnBrowseFunctionGroup")
+        Ui.Type(frmEdit, "txtDescription", "Lager")
+        Ui.Click(frmEdit, "btnSave")
+        Assert.Equal(0, dbcData.Query("SELECT ID FROM FunctionGroup_ML WHERE FunctionGroupID = 2").Rows.Count)
+        dbcData.Execute("UPDATE FunctionGroup_ML SET Code = 'FG9' WHERE FunctionGroupID = @p0", lGroup)
 
         ' View mode is read-only.
         Dim frmView As Form = Ui.Shown(Of Form)(hstGerman.GetMenuForm("mnufunctiongroup_view", False))

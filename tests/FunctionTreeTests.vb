@@ -110,6 +110,13 @@ Public Class FunctionTreeTests
         Assert.Equal("Function one", dbcData.Query("SELECT Description FROM [Function] WHERE Code = 'F1'").Rows(0)(0))
         Assert.Equal("Funktion eins", dbcData.Query("SELECT Description FROM Function_ML WHERE FunctionID = 1 AND LanguageID = 2").Rows(0)(0))
         Assert.Contains("Funktion eins", Shape(Ui.Find(Of TreeView)(frmTree, "trvFunctions").Nodes))
+
+        ' The item dialog opened with no function makes one when it is saved.
+        Dim frmItem As BrataTec.frmFunctionItem = Ui.Shown(Of BrataTec.frmFunctionItem)(New BrataTec.frmFunctionItem With {.FunctionClass = Nothing})
+        Ui.Find(Of TextBox)(frmItem, "txtName").Text = "N9"
+        Ui.Find(Of TextBox)(frmItem, "txtTitle").Text = "New nine"
+        Ui.Click(frmItem, "btnSave")
+        Assert.Equal("N9", frmItem.FunctionClass.Code)
     End Sub
 
 End Class

@@ -37,6 +37,12 @@ Public Class LookupTests
         Dim txtCountry As AdvancedTextBox.AdvancedTextBox = Ui.Find(Of AdvancedTextBox.AdvancedTextBox)(frmUser, "txtCountry")
         Assert.Equal(22L, txtCountry.ID)
         Assert.Equal("Germany", txtCountry.Text)
+
+        ' A function group is found by its description as well.
+        Dim lID As Long
+        Dim sCode As String = ""
+        Assert.True(New BrataTec.clsFunctionGroup().GetDetails(lID, sCode, "Stock", "", "", eSearchField.Desc, hstHost.Handler))
+        Assert.Equal("FG2", sCode)
     End Sub
 
 End Class

@@ -21,14 +21,17 @@ Public Class ReportTests
     <Fact>
     Public Sub User_permissions_tick_granted_functions_and_grey_partly_granted_parents()
         Dim hstHost As Example.Host = NewHost()
+        ' Q and its child D1 are granted, D2 is not; Q's row comes after D1's.
+        TestDatabase.Data(hstHost).Execute("INSERT INTO [Function] (ID, Code, Description, SortingPosition, ParentID, Type) VALUES (20, 'Q', 'Second parent', 6, 0, 2), (16, 'D1', 'Sub one', 7, 20, 2), (17, 'D2', 'Sub two', 8, 20, 2)")
+        TestDatabase.Data(hstHost).Execute("INSERT INTO Function_FunctionGroup (FunctionID, FunctionGroupID) VALUES (16, 1), (20, 1)")
         Dim frmPermissions As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnuuserpermissions", False))
         Dim trvFunctions As TreeView = Ui.Find(Of TreeView)(frmPermissions, "tvrLANTAVIAFunctions")
         Dim fnImages = Function() String.Join(" ", trvFunctions.Nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode))).Select(Function(n) n.Name & "=" & n.SelectedImageIndex))
 
         Ui.Type(frmPermissions, "txtUserName", "ann")
-        Assert.Equal("P=2 C1=1 C2=0 C3=0 R=1", fnImages())
+        Assert.Equal("P=2 C1=1 C2=0 C3=0 R=1 Q=2 D1=1 D2=0", fnImages())
         Ui.Type(frmPermissions, "txtUserName", "cy")
-        Assert.Equal("P=0 C1=0 C2=0 C3=0 R=0", fnImages())
+        Assert.Equal("P=0 C1=0 C2=0 C3=0 R=0 Q=0 D1=0 D2=0", fnImages())
 
         ' The three states look different: unticked, ticked, grey.
         Dim fnPixels = Function(i As Integer) String.Join(",", From y In Enumerable.Range(0, 16) From x In Enumerable.Range(0, 16) Select CType(trvFunctions.ImageList.Images(i), Bitmap).GetPixel(x, y).ToArgb)

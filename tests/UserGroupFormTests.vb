@@ -55,6 +55,13 @@ Public Class UserGroupFormTests
         Assert.Equal({2L}, Links(dbcData, "SELECT UserID FROM User_UserGroup WHERE UserGroupID = " & lGroup))
         Assert.Equal("Sales team", dbcData.Query("SELECT Description FROM UserGroup WHERE ID = " & lGroup).Rows(0)(0))
 
+        ' Another group's code is refused on edit too.
+        Ui.Type(frmEdit, "txtGroupName", "UG2")
+        Ui.Type(frmEdit, "txtGroupName", "UG1")
+        Ui.Click(frmEdit, "btnSave")
+        Assert.Equal(1, dbcData.Query("SELECT ID FROM UserGroup WHERE Code = 'UG1'").Rows.Count)
+        Ui.Click(frmEdit, "btnClear")
+
         ' The member has the functions of the group's function groups.
         Assert.True(hstHost.Login("ann", "annpw"))
         Assert.True(hstHost.Security.Permission("F1"))
@@ -70,6 +77,15 @@ Public Class UserGroupFormTests
         Ui.Type(frmEdit, "txtDescription", "Verkauf")
         Ui.Click(frmEdit, "btnSave")
         Assert.Equal("Sales team", dbcData.Query("SELECT Description FROM UserGroup WHERE ID = " & lGroup).Rows(0)(0))
+
+        ' UG1 keeps its code, but another group has that code in this language: refused.
+        dbcData.Execute("UPDATE UserGroup_ML SET Code = 'UG1' WHERE UserGroupID = @p0", lGroup)
+        Ui.Type(frmEdit, "txtGroupName", "UG1")
+        Ui.Type(frmEdit, "txtDescription", "Sachbearbeiter")
+        Ui.Click(frmEdit, "btnSave")
+        Assert.Equal(0, dbcData.Query("SELECT ID FROM UserGroup_ML WHERE UserGroupID = 1").Rows.Count)
+        dbcData.Execute("UPDATE UserGroup_ML SET Code = 'UG9' WHERE UserGroupID = @p0", lGroup)
+        Ui.Click(frmEdit, "btnClear")
         Ui.Type(frmEdit, "txtGroupName", "UG9")
         Assert.Equal("Verkauf", Ui.Find(Of TextBox)(frmEdit, "txtDescription").Text)
 
