@@ -329,6 +329,8 @@ Module Mod_FunctionGroup
               Case TrueFalseErrorType.True
                 gchlHandler.MLMsg_Handler("frmFunctionGroup_7", MsgBoxStyle.Exclamation)
                 Return False
+              Case TrueFalseErrorType.Error
+                Return False
             End Select
           Case TrueFalseErrorType.Error
             '-- An error occured
@@ -382,9 +384,8 @@ Module Mod_FunctionGroup
 
       '-- Run the script
       If gdbcConnector.BeginTransaction Then
-        ' The value returned by CommitTransaction is not checked here.
-        If gdbcConnector.ExecTransaction(sSQL) Then
-          gdbcConnector.CommitTransaction()
+        ' A failed commit takes the same rollback path as a failed script.
+        If gdbcConnector.ExecTransaction(sSQL) AndAlso gdbcConnector.CommitTransaction() Then
           Return True
         Else
           gdbcConnector.RollbackTransaction()
@@ -603,8 +604,8 @@ Module Mod_FunctionGroup
   End Function
 
   ''' <summary>
-  ''' Returns True whether or not a row was found, including for an empty key. Callers tell
-  ''' not-found apart by ID still being 0 after the clear.
+  ''' Returns True whether or not a row was found, including for an empty key, and Error when the
+  ''' read fails. Callers tell not-found apart by ID still being 0 after the clear.
   ''' </summary>
   Public Function LoadFunctionGroupDetail(ByRef typFunctionGroup As TB_FunctionGroup, ByRef typSearchOption As SearchFunctionGroup_OptionTypes) As TrueFalseErrorType
     Try
@@ -649,6 +650,7 @@ Module Mod_FunctionGroup
 
           Case TrueFalseErrorType.Error
             gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod().Name, gdbcConnector.GetErrorException(), MsgBoxStyle.Critical)
+            Return TrueFalseErrorType.Error
         End Select
 
       End If

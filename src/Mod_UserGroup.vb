@@ -163,8 +163,7 @@ Module Mod_UserGroup
                     ' failure rolls back the group row and all its links together. If the
                     ' transaction cannot be started, nothing is run.
                     If gdbcConnector.BeginTransaction() = True Then
-                        If gdbcConnector.ExecTransaction(strSQL) = True Then
-                            gdbcConnector.CommitTransaction()
+                        If gdbcConnector.ExecTransaction(strSQL) = True AndAlso gdbcConnector.CommitTransaction() Then
                             Return True
                         Else
                             gdbcConnector.RollbackTransaction()
@@ -301,8 +300,7 @@ Module Mod_UserGroup
             '*** Above validation part is passsed - End
 
             If gdbcConnector.BeginTransaction() = True Then
-                If gdbcConnector.ExecTransaction(strSQL) = True Then
-                    gdbcConnector.CommitTransaction()
+                If gdbcConnector.ExecTransaction(strSQL) = True AndAlso gdbcConnector.CommitTransaction() Then
                     Return True
                 Else
                     gdbcConnector.RollbackTransaction()
@@ -436,6 +434,7 @@ Module Mod_UserGroup
                         End With
                     Case TrueFalseErrorType.Error
                         gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod.Name, gdbcConnector.GetErrorException, MsgBoxStyle.Critical)
+                        Return TrueFalseErrorType.Error
                 End Select
             End If
             dtsResult = Nothing

@@ -356,7 +356,8 @@ Public Class SecurityClass
                         gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod.Name, gdbcConnector.GetErrorException, MsgBoxStyle.Critical)
                         Return False
                     Case TrueFalseErrorType.True
-
+                        ' No row has this code, so there is nothing to remove.
+                        Return True
                     Case TrueFalseErrorType.False
 
                 End Select
@@ -367,6 +368,7 @@ Public Class SecurityClass
                 Dim clsFunctionTemp As cls_Function
 
                 For i As Integer = 0 To dstCheck.Tables(0).Rows.Count - 1
+                    sSQL = String.Empty
                     clsFunctionTemp = clsFunction.Populate_Function(dstCheck, i)
                     dstResults = gdbcConnector.GetDataSet("SELECT * FROM [Function] WHERE [ParentID] = " & clsFunctionTemp.ID)
                     Select Case gdbcConnector.DatasetIsEmpty(dstResults)
@@ -388,6 +390,7 @@ Public Class SecurityClass
                     sSQL &= "DELETE FROM [Function_FunctionGroup] WHERE [FunctionID] = " & clsFunctionTemp.ID & vbCrLf
 
                     bOK = gdbcConnector.ExecTransaction(sSQL)
+                    If Not bOK Then Exit For
                 Next
 
                 ' Commit transaction
@@ -510,7 +513,7 @@ GracefulExit:
             If ndeNode.Parent IsNot Nothing Then
                 ' Is its parent supposed to be there?
                 If Not FunctionExists(sParentCode) Then
-                    bOK = AddParentToSecurity(ndeNode.Parent)
+                    bOK = AddParentToSecurity(ndeNode.Parent, sNotes)
                     If Not bOK Then GoTo GracefulExit
                 End If
             End If

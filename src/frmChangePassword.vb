@@ -88,6 +88,8 @@ Public Class frmChangePassword
             _typUser.Password = strNewPswd
 
             SaveChangePassword = UpdatePassword()
+            ' Not saved: the stored password is still the old one, which a retry is checked against.
+            If Not SaveChangePassword Then _typUser.Password = strOldPswd
 
         Catch ex As Exception
             Call gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)

@@ -339,6 +339,8 @@ Public Class frmFunction
                         bLockFailed = True
                     Case TrueFalseErrorType.Error
                         clsRecordLock.LockRecord(_lLockTypeID, 0, gtypConnection, Me.Text)
+                        ' View mode never unlocks, so the lock is given back here.
+                        clsRecordLock.UnLockRecord(_lLockTypeID, 0, gtypConnection)
                         bLockFailed = True
                     Case Else
                         'Do nothing.
@@ -882,8 +884,12 @@ Public Class frmFunction
         '  from the context menu
         Try
 
-            'Unset the font for the last selected node
-            If Not _ndeSelectedNode Is Nothing Then _ndeSelectedNode.NodeFont = Nothing
+            'Unset the font for the last selected node, and free the font made for it below
+            If Not _ndeSelectedNode Is Nothing Then
+                Dim fntOld As Font = _ndeSelectedNode.NodeFont
+                _ndeSelectedNode.NodeFont = Nothing
+                If fntOld IsNot Nothing Then fntOld.Dispose()
+            End If
 
             'Assign to class level variables
             _ndeSelectedNode = trvFunctions.SelectedNode

@@ -308,7 +308,7 @@ Public Class frmFunctionGroup
             typSearchOption.SearchKey = CStr(typFunctionGroup.ID)
             typSearchOption.SearchType = SearchFunctionGroup_Types.ID
 
-            ' LoadFunctionGroupDetail always answers True; a group that was not found leaves ID 0.
+            ' A group that was not found, or could not be read, leaves ID 0.
             Call LoadFunctionGroupDetail(typFunctionGroup, typSearchOption)
             If typFunctionGroup.ID > 0 Then
 

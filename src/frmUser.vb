@@ -365,6 +365,8 @@ Public Class frmUser
                                 _typUser = New cls_User
                             Case DBConnector.LockType.LockError
                                 clsRecordLock.LockRecord(_lLockTypeID, _typUser.ID, gtypConnection, _typUser.Username)
+                                'the user is not loaded, so give the lock back
+                                clsRecordLock.UnLockRecord(_lLockTypeID, _typUser.ID, gtypConnection)
 
 
                                 'clear the variable
