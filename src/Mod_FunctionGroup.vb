@@ -111,7 +111,7 @@ Module Mod_FunctionGroup
 
           '-- Insert FunctionGroup
           sSQL = GetSQL_Insert_FunctionGroup(_FunctionGroup)
-          '-- No statement (a blank code, already reported): the links below would take a stale identity
+          '-- No statement (a blank code, already reported): the links would take a stale identity
           If sSQL = "" Then Return False
 
           '-- Get AutoFunctionGroupID (this variable will be declared earlier in the script)
