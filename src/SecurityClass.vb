@@ -166,7 +166,7 @@ Public Class SecurityClass
             Dim sSQL As String
             Dim dstCheck As DataSet
 
-            Dim objCommEsk As New CommonLibrary.Encryption("CommonLibrary.Encryption")
+            Dim objEncrypt As New CommonLibrary.Encryption("CommonLibrary.Encryption")
             Dim clsTheUser As cls_User
             If sUserName = "" Then
                 clsTheUser = clsUser.GetUser(lUserID)
@@ -174,7 +174,7 @@ Public Class SecurityClass
             End If
 
             sUserName = sUserName.ToLower
-            objCommEsk.Encrypt(sUserName)
+            objEncrypt.Encrypt(sUserName)
 
             ' Check to see if this is user ==> ADMIN
             If sUserName = ADMIN_USER Then

@@ -320,13 +320,13 @@ Public Class clsUserGroup_FunctionGroup
 
   Public Shared Function GetUserGroup_FunctionGroupList(ByVal sSearchClause As String, _
                                          ByVal typConnection As clsConnectionVars) As List(Of cls_UserGroup_FunctionGroup)
-    Dim lturnList As New List(Of cls_UserGroup_FunctionGroup)
+    Dim colReturnList As New List(Of cls_UserGroup_FunctionGroup)
     Try
       Dim sSQLString As String = GetSQL_UserGroup_FunctionGroup(typConnection, sSearchClause)
 
       Dim dtsDataset As DataSet = typConnection.dbcConnector.GetDataSet(sSQLString)
       ' On error the empty list created above is returned, so callers never receive Nothing.
-      lturnList = Populate_UserGroup_FunctionGroupList(dtsDataset, typConnection)
+      colReturnList = Populate_UserGroup_FunctionGroupList(dtsDataset, typConnection)
 
     Catch ex As Exception
       typConnection.chlHandler.Err_Handler( _
@@ -334,7 +334,7 @@ Public Class clsUserGroup_FunctionGroup
         ex, _
         MsgBoxStyle.Critical)
     End Try
-    Return lturnList
+    Return colReturnList
   End Function
 
 End Class

@@ -922,7 +922,7 @@ Public Class frmFunction
 
     ' The form's KeyDown (KeyPreview is set in the designer): Mono's TreeView moves the selection on an
     ' arrow key before it raises its own KeyDown, so the form takes the keys first and marks a move handled.
-    Private Sub trvFunctions_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub frmFunction_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         'KeyDown event so that Nodes can be moved up and down with ctrl + up & down arrow key
         Try
             'Only allow non-browsing keys

@@ -80,15 +80,15 @@ Partial Public Class frmFunctionGroup_ListBox
                 If Not .CurrentRowIndex >= 0 Then Exit Sub
                 If IsDBNull(.Item(.CurrentRowIndex, 0)) Then Exit Sub
                 If Val(.Item(.CurrentRowIndex, 0)) < 1 Then Exit Sub
-                Dim _InterfaceType As New Mod_FunctionGroup.TB_FunctionGroup
+                Dim typFunctionGroup As New Mod_FunctionGroup.TB_FunctionGroup
 
-                _InterfaceType.ID = Val(.Item(.CurrentRowIndex, 0))
+                typFunctionGroup.ID = Val(.Item(.CurrentRowIndex, 0))
                 ' GetMenuForm may return Nothing, and then no form is shown.
                 Dim frm As frmFunctionGroup = gchlHandler.ApplicationObject.GetMenuForm("mnu" & _sFunctionText & "functiongroup_edit", False)
 
                 If Not IsNothing(frm) Then
                     With frm
-                        .FunctionGroup = _InterfaceType
+                        .FunctionGroup = typFunctionGroup
                         .Show()
                     End With
 
@@ -110,14 +110,14 @@ Partial Public Class frmFunctionGroup_ListBox
                 If Not .CurrentRowIndex >= 0 Then Exit Sub
                 If IsDBNull(.Item(.CurrentRowIndex, 0)) Then Exit Sub
                 If Val(.Item(.CurrentRowIndex, 0)) < 1 Then Exit Sub
-                Dim _InterfaceType As New Mod_FunctionGroup.TB_FunctionGroup
+                Dim typFunctionGroup As New Mod_FunctionGroup.TB_FunctionGroup
 
-                _InterfaceType.ID = Val(.Item(.CurrentRowIndex, 0))
+                typFunctionGroup.ID = Val(.Item(.CurrentRowIndex, 0))
                 Dim frm As frmFunctionGroup = gchlHandler.ApplicationObject.GetMenuForm("mnu" & _sFunctionText & "functiongroup_view", False)
 
                 If Not IsNothing(frm) Then
                     With frm
-                        .FunctionGroup = _InterfaceType
+                        .FunctionGroup = typFunctionGroup
                         .Show()
                     End With
 
@@ -129,7 +129,7 @@ Partial Public Class frmFunctionGroup_ListBox
     End Sub
 
 
-    Private Sub frmConsignmentListing_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmFunctionGroup_ListBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Initialise()
         Catch excep As Exception

@@ -261,14 +261,14 @@ Public Class frmUser
 
             Dim frmUserGroupList As frmUserGroup_ListBox
             Dim iBelongsTo As DBConnector.TrueFalseErrorType
-            Dim dlgresul As DialogResult
+            Dim dlgResult As DialogResult
 
             'Open the prompt
             frmUserGroupList = CType(gchlHandler.ApplicationObject.GetForm("mnuusergroup_listbox"), frmUserGroup_ListBox)
-            dlgresul = frmUserGroupList.ShowDialog(Me)
+            dlgResult = frmUserGroupList.ShowDialog(Me)
 
             'If OK is press
-            If dlgresul = DialogResult.OK Then
+            If dlgResult = DialogResult.OK Then
 
                 'Check if it already there
                 iBelongsTo = IsGroupBelongToUser(frmUserGroupList.ID)

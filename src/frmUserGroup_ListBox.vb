@@ -132,7 +132,7 @@ Public Class frmUserGroup_ListBox
     End Sub
 #End Region
 
-    Private Sub frmConsignmentListing_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmUserGroup_ListBox_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             Call Initialise()
 

@@ -142,7 +142,7 @@ Public Class frmUserListBox
         End Try
     End Sub
 
-    Private Sub frmConsignmentListing_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUserListBox_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
             Initialise()

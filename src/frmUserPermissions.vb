@@ -107,7 +107,7 @@ Public Class frmUserPermissions
         Dim intRowIndex As Integer
         Dim ndeCheckItem As TreeNode
         Dim ndeNode As TreeNode
-        Dim blnAllTheSame As Boolean
+        Dim blnAnyDifferent As Boolean
         Dim eTickUntickGray As TickUntickGray
 
         Try
@@ -158,7 +158,7 @@ Public Class frmUserPermissions
                                     'Look at the child nodes and if any are different then all need to be set to gray
                                     '  otherwise the parent node will become ticked or unticked and hide the taht fact
                                     '  that this node is incorrectly assigned
-                                    blnAllTheSame = False
+                                    blnAnyDifferent = False
                                     ndeCheckItem = ndeNode.Parent
                                     For intChildIndex As Integer = 0 To ndeCheckItem.Nodes.Count - 1
                                         ' Siblings not yet reached in the result set still hold
@@ -169,12 +169,12 @@ Public Class frmUserPermissions
                                         ' the parent shows 1.
                                         If ndeCheckItem.Nodes(intChildIndex).SelectedImageIndex <> eTickUntickGray Then
                                             SetTickedValue(ndeCheckItem, TickUntickGray._Grayed)
-                                            blnAllTheSame = True
+                                            blnAnyDifferent = True
                                             Exit For
                                         End If
                                     Next
 
-                                    If blnAllTheSame = False Then
+                                    If blnAnyDifferent = False Then
                                         SetTickedValue(ndeCheckItem, eTickUntickGray)
                                     End If
                                 End If
@@ -215,16 +215,16 @@ Public Class frmUserPermissions
                 Else
                     'If this node has been ticked or unticked then check sibling nodes to see whether the
                     '  parent node should be set to the same value or set to grayed
-                    Dim blnAllTheSame As Boolean = False
+                    Dim blnAnyDifferent As Boolean = False
                     For intChildIndex As Integer = 0 To ndeParentNode.Nodes.Count - 1
                         If ndeParentNode.Nodes(intChildIndex).SelectedImageIndex <> eTickValue Then
                             eChildValue = TickUntickGray._Grayed
-                            blnAllTheSame = True
+                            blnAnyDifferent = True
                             Exit For
                         End If
                     Next
 
-                    If blnAllTheSame = False Then
+                    If blnAnyDifferent = False Then
                         eChildValue = eTickValue
                     End If
                 End If
