@@ -518,7 +518,7 @@ Module Mod_FunctionGroup
       sSQL &= " FFG.[FunctionID], "
       ' Every returned function gets the constant 1 in Checked, marking it as already in the
       ' group.
-      sSQL &= "" & 1 & " AS [Checked] "
+      sSQL &= YesNoType.Yes & " AS [Checked] "
       sSQL &= " FROM "
       sSQL &= "   [Function_FunctionGroup] AS [FFG] "
       ' With the default 0, this matches only link rows whose FunctionGroupID is 0.
@@ -559,7 +559,7 @@ Module Mod_FunctionGroup
       If _SearchOption.ActiveOnly Then
         ' With no search type set, ActiveOnly becomes the whole condition.
         If sWHERE.Length > 0 Then sWHERE &= " AND "
-        sWHERE &= " [Active] = " & 1
+        sWHERE &= " [Active] = " & YesNoType.Yes
       End If
 
       If sWHERE.Length > 0 Then sWHERE = " WHERE " & sWHERE

@@ -44,7 +44,7 @@ Public Class clsFunctionGroup
             ' The AND relies on a WHERE clause having been added above. The web-group filter
             ' applies only when sSearch1 is a positive number.
             If sSearch1 <> "" And Val(sSearch1) > 0 Then
-                sSQL = sSQL & " AND IsWebGroup = " & 1
+                sSQL = sSQL & " AND IsWebGroup = " & YesNoType.Yes
             End If
 
             dtsData = chlHandler.DatabaseObject.GetDataSet(sSQL)

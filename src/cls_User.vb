@@ -57,7 +57,7 @@ Public Class cls_User
 	<cls_Sync.Field(Sync:=True, DependantClass:="Param.PURCHASE_ORDER_AUTH_LEVEL")>
 	Public AuthorisationLevelID As Long = 0
 	<cls_Sync.Field(Sync:=True)>
-	Public PDAUserFlag As YesNoType = CType(0, YesNoType)
+	Public PDAUserFlag As YesNoType = YesNoType.No
   <cls_Sync.Field(Sync:=False)> Public DefaultLanguageID As Long
   <cls_Sync.Field(Sync:=True, DependantClass:="Param.SECURITY_LEVEL")> Public SecurityLevelID As Long
   <cls_Sync.Field(Sync:=False)> Public DefaultWorkCentreID As Long = 0

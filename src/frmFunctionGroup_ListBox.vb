@@ -171,7 +171,7 @@ Partial Public Class frmFunctionGroup_ListBox
         Dim Sql As String = String.Empty
         Try
             If chkActive.Checked Then
-                Sql = " Active = " & 1
+                Sql = " Active = " & YesNoType.Yes
             End If
 
         Catch excep As Exception

@@ -460,11 +460,10 @@ Public Class frmUserGroup
 
                 'Check to see if the record is locked and if so then the user cannot lock the record.
                 If _eMode = enumFormOpeningMode.EditWithBrowse And _typUserGroup.ID > 0 Then
-                    ' A CheckLock result of 0 means no lock is held, so this form takes it. A
-                    ' result of 1 means another user holds it, and strLockedBy names them in the
-                    ' message.
+                    ' When no lock is held, this form takes it. When another user holds it,
+                    ' strLockedBy names them in the message.
                     Select Case clsRecordLock.CheckLock(_lLockTypeID, typUserGroup.ID, False, gtypConnection, strLockedBy)
-                        Case 0
+                        Case LockType.NotLocked
                             ' The description is passed with the lock as its label.
                             If clsRecordLock.LockRecord(_lLockTypeID, typUserGroup.ID, gtypConnection, typUserGroup.Description) = False Then
                                 'Failed to lock record
@@ -474,14 +473,14 @@ Public Class frmUserGroup
                                 txtGroupName.ID = 0
                                 Exit Sub
                             End If
-                        Case 1
+                        Case LockType.UserLocked
                             gchlHandler.MLMsg_Handler("stdRecordLocked", MsgBoxStyle.Exclamation, strLockedBy)
                             typUserGroup = Nothing
                             txtGroupName.ID = 0
                             Exit Sub
-                        ' On -1 the record is cleared and nothing is shown on the form, so the lock
-                        ' taken here is given back.
-                        Case -1
+                        ' On an error the record is cleared and nothing is shown on the form, so the
+                        ' lock taken here is given back.
+                        Case LockType.LockError
                             clsRecordLock.LockRecord(_lLockTypeID, typUserGroup.ID, gtypConnection, typUserGroup.Description)
                             clsRecordLock.UnLockRecord(_lLockTypeID, typUserGroup.ID, gtypConnection)
                             typUserGroup = Nothing

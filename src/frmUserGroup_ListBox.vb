@@ -174,7 +174,7 @@ Public Class frmUserGroup_ListBox
             ' The clause has no WHERE keyword. Checked gives " Active = 1". Unchecked gives an
             ' empty string, so all groups are listed.
             If chkActive.Checked Then
-                lsSQL = " Active = " & 1
+                lsSQL = " Active = " & YesNoType.Yes
             End If
 
 
