@@ -224,7 +224,7 @@ Module Mod_FunctionGroup
       sSQL &= " WHERE "
       sSQL &= " [ID] "
       sSQL &= " = "
-      sSQL &= "" & tbFunctionGroup.ID & ""
+      sSQL &= tbFunctionGroup.ID
       Return sSQL
     Catch ex As Exception
       gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod().Name, ex, MsgBoxStyle.Critical)
@@ -259,10 +259,10 @@ Module Mod_FunctionGroup
       sSQL &= "  " & gdbcConnector.Str2SQL(tbFunctionGroup.Code)
       sSQL &= ", " & gdbcConnector.Str2SQL(tbFunctionGroup.Description)
       sSQL &= ", " & gdbcConnector.Str2SQL(tbFunctionGroup.Notes)
-      sSQL &= ", " & tbFunctionGroup.Active & ""
+      sSQL &= ", " & tbFunctionGroup.Active
       sSQL &= ", getdate() "
       sSQL &= ", getdate() "
-      sSQL &= ", " & tbFunctionGroup.IsWebGroup & ""
+      sSQL &= ", " & tbFunctionGroup.IsWebGroup
       sSQL &= " ) "
       Return sSQL
     Catch ex As Exception
@@ -432,7 +432,7 @@ Module Mod_FunctionGroup
       sSQL &= " WHERE "
       sSQL &= " [ID] "
       sSQL &= " = "
-      sSQL &= "" & tbFunctionGroup.ID & ""
+      sSQL &= tbFunctionGroup.ID
       Return sSQL
     Catch ex As Exception
       gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod().Name, ex, MsgBoxStyle.Critical)
@@ -462,7 +462,7 @@ Module Mod_FunctionGroup
       sSQL &= " WHERE "
       sSQL &= " [ID] "
       sSQL &= " = "
-      sSQL &= "" & tbFunctionGroup.ID & ""
+      sSQL &= tbFunctionGroup.ID
       Return sSQL
     Catch ex As Exception
       gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod().Name, ex, MsgBoxStyle.Critical)
@@ -513,7 +513,6 @@ Module Mod_FunctionGroup
     Try
 
       Dim sSQL As String = ""
-      Dim sWHERE As String = ""
       sSQL &= " SELECT "
       sSQL &= " FFG.[FunctionID], "
       ' Every returned function gets the constant 1 in Checked, marking it as already in the
@@ -522,7 +521,7 @@ Module Mod_FunctionGroup
       sSQL &= " FROM "
       sSQL &= "   [Function_FunctionGroup] AS [FFG] "
       ' With the default 0, this matches only link rows whose FunctionGroupID is 0.
-      sSQL &= "   WHERE FFG.FunctionGroupID = " & _FunctionGroupID & ""
+      sSQL &= "   WHERE FFG.FunctionGroupID = " & _FunctionGroupID
       Return gdbcConnector.GetDataSet(sSQL)
     Catch ex As Exception
       gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod().Name, ex, MsgBoxStyle.Critical)

@@ -370,8 +370,7 @@ Module Mod_UserGroup
 
             strSQL = strSQL & " ) AS [UserGroupTable] "
             strSQL = strSQL & strCond
-            Dim dtsResult As DataSet = gdbcConnector.GetDataSet(strSQL)
-            Return dtsResult
+            Return gdbcConnector.GetDataSet(strSQL)
         Catch ex As Exception
             gchlHandler.Err_Handler(System.Reflection.MethodBase.GetCurrentMethod.Name, ex, MsgBoxStyle.Critical)
             Return Nothing

@@ -23,7 +23,6 @@ Module Mod_UserGroup_FunctionGroup
         Try
 
             Dim strSQLAction As String = ""
-            Dim strFilter As String = ""
             Dim lngSearchKey As Long = 0
             ' A non-numeric SearchKey becomes 0, so the query filters on ID 0.
             Long.TryParse(_SearchOption.SearchKey, lngSearchKey)

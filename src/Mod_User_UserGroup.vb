@@ -69,7 +69,6 @@ Module Mod_User_UserGroup
         Try
 
             Dim strSQLAction As String = ""
-            Dim strFilter As String = ""
             Dim lngSearchKey As Long = 0
             ' A SearchKey that does not parse leaves lngSearchKey at 0. The query then filters on
             ' ID 0.

@@ -401,10 +401,8 @@ Public Class SecurityClass
                 ' Remove function from list after successful transaction
                 If bOK Then
 
-                    If bOK Then
-                        If IsSuperUser Then _hstPermission.Remove(sCode.ToLower)
-                        If _hstFunctions IsNot Nothing Then _hstFunctions.Remove(sCode.ToLower)
-                    End If
+                    If IsSuperUser Then _hstPermission.Remove(sCode.ToLower)
+                    If _hstFunctions IsNot Nothing Then _hstFunctions.Remove(sCode.ToLower)
 
                 Else
                     gdbcConnector.RollbackTransaction()
@@ -682,9 +680,7 @@ GracefulExit:
 
     Public Function UpdateMultipleMenuSecurityItems(ByVal sExistingCode As String, ByVal sNewCode As String, ByVal sDescription As String, ByVal eType As enumFunctionType, Optional ByVal sNotes As String = "") As Boolean
         Dim bOK As Boolean = False
-        Dim sSQL As String = ""
         Dim clsTheFunction As cls_Function = Nothing
-        Dim clsFunctionParent As cls_Function = Nothing
 
         Try
             Dim dstResults As DataSet = gdbcConnector.GetDataSet(clsFunction.GetSQL_Function("WHERE Code = " & gdbcConnector.Str2SQL(sExistingCode)))

@@ -74,7 +74,7 @@ Public Class clsFunction
 
 				Case TrueFalseErrorType.FalseValue
 
-					With dtsDataset.Tables(0).Rows((lRow))
+					With dtsDataset.Tables(0).Rows(lRow)
 
 						typFunction.ID = CType(.Item("ID"), Long)
 						typFunction.Code = .Item("Code").ToString
@@ -165,7 +165,7 @@ Public Class clsFunction
 				GetSQL_Insert_Function &= ", " & gdbcConnector.Str2SQL(.Description)
 				GetSQL_Insert_Function &= ", " & .SortingPosition
 				GetSQL_Insert_Function &= ", " & .ParentID
-				GetSQL_Insert_Function &= ", " & CType(.Type, Integer)
+				GetSQL_Insert_Function &= ", " & .Type
 				' LastUpdated on insert always takes the server clock, and ID is left for the
 				' database to assign.
 				GetSQL_Insert_Function &= ", GETDATE()"
@@ -319,7 +319,6 @@ Public Class clsFunction
 
 			Dim sSQL As String
 			Dim bolDone As Boolean
-			Dim tmpID As Long
 
 			Dim ID_Hash As New Hashtable
 

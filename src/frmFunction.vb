@@ -212,7 +212,6 @@ Public Class frmFunction
         Try
             'New functions class - to add to list
             Dim typFunc As New cls_Function
-            Dim typEmpty As New cls_Function
 
             Dim frmFunc As Object = New frmFunctionItem
 

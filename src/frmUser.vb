@@ -65,7 +65,7 @@ Public Class frmUser
     Private Sub frmUser_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         Try
-            _lLockTypeID = CLng(gtypConnection.prmParameters.GetParamID("RECORD_LOCK_TYPE", ManageParameters.SearchParam_Types.Type, CStr(228), SearchParam_SortByTypes.Code))
+            _lLockTypeID = gtypConnection.prmParameters.GetParamID("RECORD_LOCK_TYPE", ManageParameters.SearchParam_Types.Type, "228", SearchParam_SortByTypes.Code)
 
             'Initialise the textboxes
             InitialiseTextBoxes()

@@ -717,8 +717,6 @@ Public Class frmUserGroup
                 End If
             End If
 
-            Dim strLockedBy1 As String = ""
-
             'Populate user group information
             With _typUserGroup
 

@@ -81,7 +81,7 @@ Public Class frmUserPermissions
                 ' The node is registered only after it is placed, so later children can find it. A
                 ' duplicate ID replaces the earlier entry, and that earlier node no longer
                 ' receives permission updates.
-                _hstNodes.Item(item.Value.ID) = CType(ndeNewNode, Object)
+                _hstNodes.Item(item.Value.ID) = ndeNewNode
             Next
 
             ' Only the root nodes are expanded, so exactly one level of children is visible.
@@ -295,14 +295,11 @@ Public Class frmUserPermissions
 
     Private Sub Functions_NodeMouseHover(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseHoverEventArgs) Handles tvrLANTAVIAFunctions.NodeMouseHover
         Try
-            Dim t As System.Windows.Forms.TreeView = CType(sender, TreeView)
-            Dim n As New System.Windows.Forms.TreeNode
-            n = e.Node
+            Dim n As System.Windows.Forms.TreeNode = e.Node
             If Not n Is Nothing Then
                 ' Name holds the function Code set in LoadFunctions.
                 lblNodeInformation.Text = n.Name
             End If
-            t = Nothing
         Catch ex As Exception
             gchlHandler.Err_Handler(System.Reflection.MethodInfo.GetCurrentMethod.Name, ex, MsgBoxStyle.Critical)
         End Try
