@@ -56,12 +56,13 @@ Namespace Global.ICSGrid
             ShowTable(TryCast(DataSource, DataTable))
         End Sub
 
-        ''' <summary>Shows the rows of the table, leaving out the hidden columns.</summary>
+        ''' <summary>Shows the rows of the table, leaving out the hidden columns, with no row selected.</summary>
         Friend Sub ShowTable(ByVal dtbRows As DataTable)
             If dtbRows Is Nothing Then Return
             For Each dclColumn As DataColumn In dtbRows.Columns
                 If _lstHiddenColumns.Contains(dclColumn.ColumnName) Then dclColumn.ColumnMapping = MappingType.Hidden
             Next
+            ResetSelection()
             DataSource = Nothing
             DataSource = dtbRows
         End Sub

@@ -11,12 +11,18 @@ Public Class ListingTests
         Dim hstHost As Example.Host = Sample.NewHost()
         Dim frmList As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnuuserlisting", False))
         Assert.Equal({"admin", "ann", "bob"}, Ui.Rows(frmList).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Username"))).ToArray)
-        Ui.Find(Of CheckBox)(frmList, "chkActive").Checked = False
+        Dim chkActive As CheckBox = Ui.Find(Of CheckBox)(frmList, "chkActive")
+        chkActive.Checked = False
         Ui.Pump()
         Assert.Equal(4, Ui.Rows(frmList).Rows.Count)
 
+        ' A row chosen in a longer list is not kept when the list gets shorter.
         Dim grdList As DataGrid = Ui.Find(Of DataGrid)(frmList, "dgListing")
-        grdList.CurrentRowIndex = 2
+        Ui.ClickRowHeader(grdList, 3)
+        chkActive.Checked = True
+        Ui.Pump()
+        Ui.ClickRowHeader(grdList, 2)
+        Assert.True(grdList.IsSelected(2))
         grdList.ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Edit").PerformClick()
         Ui.Pump()
         Dim frmEdit As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Name = "frmUser_Edit")

@@ -34,6 +34,14 @@ Public Module Ui
         Pump()
     End Sub
 
+    ''' <summary>Presses the mouse on a grid row's header, as a user chooses a row.</summary>
+    Public Sub ClickRowHeader(ByVal grdList As DataGrid, ByVal iRow As Integer)
+        Dim rctCell As Rectangle = grdList.GetCellBounds(iRow, 0)
+        Dim mevClick As New MouseEventArgs(MouseButtons.Left, 1, rctCell.X - grdList.RowHeaderWidth \ 2, rctCell.Y + rctCell.Height \ 2, 0)
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grdList, {mevClick})
+        Pump()
+    End Sub
+
     ''' <summary>The rows a listing's grid shows.</summary>
     Public Function Rows(ByVal frmList As Form) As DataTable
         Return CType(Find(Of DataGrid)(frmList, "dgListing").DataSource, DataTable)
