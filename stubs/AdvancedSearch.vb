@@ -108,10 +108,11 @@ Namespace Global.AdvancedSearch
             dgListing.ShowTable(Database(CentralHandler).Query(sSQL, Parameters))
         End Sub
 
-        ''' <summary>The only row of the configured SELECT whose column iColumn equals sValue (ignoring case), or Nothing.</summary>
+        ''' <summary>The only row of the list's SELECT, as the list and its query object make it but without their condition, whose column iColumn equals sValue (ignoring case), or Nothing.</summary>
         Friend Function FindRow(ByVal chlHandler As Global.CentralHandlerLibrary.Handler, ByVal iColumn As Integer, ByVal sValue As String) As DataRow
             Dim drwFound As DataRow = Nothing
-            For Each drwRow As DataRow In Database(chlHandler).Query(ConfiguredSQL(chlHandler, Name), Parameters).Rows
+            Initialise()
+            For Each drwRow As DataRow In Database(chlHandler).Query(dgListing.SQL_Statement, Parameters).Rows
                 If String.Equals(drwRow(iColumn).ToString, sValue, StringComparison.OrdinalIgnoreCase) Then
                     If drwFound IsNot Nothing Then Return Nothing
                     drwFound = drwRow

@@ -31,6 +31,15 @@ Public Class LookupTests
         Assert.Equal(3L, txtUser.ID)
         Assert.Equal("bob", txtUser.Text)
 
+        ' A user in no user group, whom the user list offers, is found by name and by a pick from the list.
+        Dim frmEdit As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnuedituser", False))
+        Ui.Type(frmEdit, "txtUsername", "cy")
+        Assert.Equal("cy", Ui.Find(Of TextBox)(frmEdit, "txtName").Text)
+        Dim frmView As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnuviewuser", False))
+        Ui.PickWhenShown(Of BrataTec.frmUserListBox)("admin")
+        Ui.Click(frmView, "btnBrowseCode")
+        Assert.Equal("admin", Ui.Find(Of TextBox)(frmView, "txtUsername").Text)
+
         ' A country is a Param row of its type, typed by code and shown by description.
         Dim frmUser As Form = Ui.Shown(Of Form)(hstHost.GetMenuForm("mnuadduser", False))
         Ui.Type(frmUser, "txtCountry", "de")
