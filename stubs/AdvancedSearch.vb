@@ -108,7 +108,7 @@ Namespace Global.AdvancedSearch
             dgListing.ShowTable(Database(CentralHandler).Query(sSQL, Parameters))
         End Sub
 
-        ''' <summary>The only row of the list's SELECT, as the list and its query object make it but without their condition, whose column iColumn equals sValue (ignoring case), or Nothing.</summary>
+        ''' <summary>The only row of the SELECT that the list runs, without its condition, whose column iColumn equals sValue (ignoring case), or Nothing.</summary>
         Friend Function FindRow(ByVal chlHandler As Global.CentralHandlerLibrary.Handler, ByVal iColumn As Integer, ByVal sValue As String) As DataRow
             Dim drwFound As DataRow = Nothing
             Initialise()
